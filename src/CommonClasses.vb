@@ -1,6 +1,36 @@
 Option Strict Off
 Option Explicit On
 
+Friend Class ChangeDepends
+	Inherits Object
+	Private mvarEnabled As Boolean
+	Public Property Enabled() As Boolean
+		Get
+			Enabled = mvarEnabled
+		End Get
+		Set(ByVal value As Boolean)
+			mvarEnabled = value
+		End Set
+	End Property
+	Private mvarDependVar As VarInfo
+	Public Property DependVar() As VarInfo
+		Get
+			DependVar = mvarDependVar
+		End Get
+		Set(ByVal value As VarInfo)
+			mvarDependVar = value
+		End Set
+	End Property
+	Private Sub Class_Initialize_Renamed()
+		mvarDependVar = New VarInfo
+	End Sub
+	Public Sub New()
+		Class_Initialize_Renamed()
+	End Sub
+End Class
+Friend Class CycleControls
+	Inherits Object
+End Class
 Friend Class Others
 	Inherits Object
 	Private mvarTakeSnapshot As Boolean
@@ -215,7 +245,7 @@ Friend Class StepInfo
 		Dim tempStep As Integer
 		tempRamp = 0
 		tempStep = 0
-		With mvarManipulated
+		With Manipulated
 			For lLoop = 1 To .Count
 				If .Item(lLoop).RampControls.RampTime.Value > tempRamp Then
 					tempRamp = .Item(lLoop).RampControls.RampTime.Value
@@ -299,7 +329,7 @@ Friend Class StepInfo
 		Dim tempManipVar As ManipVar
 		Ramps = False
 		With mvarManipulated
-			For Each tempManipVar In mvarManipulated
+			For Each tempManipVar In Manipulated
 				With tempManipVar
 					If .RampControls.RampType <> 0 Then
 						Ramps = True
