@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class VariableSelectorTests
 
   ' Sorted by the list: Flow.In, level, pressure.Reactor, Tank, Temp1
