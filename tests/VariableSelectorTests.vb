@@ -14,25 +14,19 @@ Public Class VariableSelectorTests
   End Sub
 
   <Fact>
-  Public Sub SelectJoinsTheSelectedPaths()
-    Using selector As frmList = ShownSelector()
-      selector.lstMain.SetSelected(1, True)
-      selector.lstMain.SetSelected(3, True)
-      selector._cmdMain_0.Enabled = True
-      selector._cmdMain_0.PerformClick()
-      Assert.True(selector.SelectionMade)
-      Assert.Equal("level|Tank", selector.SelectedVariables)
-      Assert.False(selector.Visible)
-    End Using
-  End Sub
-
-  <Fact>
-  Public Sub SelectWithNothingSelectedKeepsTheFormOpen()
+  Public Sub SelectJoinsTheSelectedPathsAndNeedsASelection()
     Using selector As frmList = ShownSelector()
       selector._cmdMain_0.Enabled = True
       selector._cmdMain_0.PerformClick()
       Assert.False(selector.SelectionMade)
       Assert.True(selector.Visible)
+
+      selector.lstMain.SetSelected(1, True)
+      selector.lstMain.SetSelected(3, True)
+      selector._cmdMain_0.PerformClick()
+      Assert.True(selector.SelectionMade)
+      Assert.Equal("level|Tank", selector.SelectedVariables)
+      Assert.False(selector.Visible)
     End Using
   End Sub
 
