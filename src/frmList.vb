@@ -41,8 +41,8 @@ Friend Class frmList
   End Sub
 	
   ''' <summary>
-  ''' The caller fills lstMain before the form loads; sList is only allocated when the list has
-  ''' items at that point.
+  ''' The caller fills lstMain before the form loads; with no items sList holds only the unused
+  ''' slot 0.
   ''' </summary>
   Private Sub frmList_Load(eventSender As System.Object, eventArgs As System.EventArgs) Handles MyBase.Load
     Dim i As Integer
@@ -55,6 +55,8 @@ Friend Class frmList
         For i = 1 To .Items.Count
           sList(i) = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstMain, i - 1)
         Next 
+      Else
+        ReDim sList(0)
       End If
     End With
   End Sub
@@ -104,7 +106,7 @@ Friend Class frmList
     Dim x As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(CSng(eventArgs.X))
     Dim y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(CSng(eventArgs.Y))
 
-    If (lstMain.SelectedItem IsNot Nothing) AndAlso (lstMain.SelectedItem.ToString.Length > lstMain.Width) Then
+    If (lstMain.SelectedItem IsNot Nothing) AndAlso (System.Windows.Forms.TextRenderer.MeasureText(lstMain.SelectedItem.ToString, lstMain.Font).Width > lstMain.Width) Then
       ToolTip1.SetToolTip(lstMain, CStr(lstMain.SelectedItem))
     Else
       ToolTip1.SetToolTip(lstMain, "")
@@ -210,7 +212,7 @@ Friend Class frmList
           Else
             .Text = Microsoft.VisualBasic.Left(.Text, .SelectionStart - 1)
             If .SelectionStart <= 0 Then
-              .Text = ""
+              .SelectionStart = Len(.Text)
             End If
           End If
           If ((.SelectionStart <= 0) Or .Text = "") And cmdMain(0).Enabled = True Then

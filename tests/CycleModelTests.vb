@@ -104,9 +104,9 @@ Public Class CycleModelTests
   <Fact>
   Public Sub RampsFollowTheRampTypes()
     Dim stepItem As New StepInfo
-    Assert.False(stepItem.Ramps())
-    Assert.Equal(0.0, stepItem.GtRampTime())
     Assert.Equal(0, stepItem.LongestRamp())
+    Assert.False(New StepInfo().Ramps())
+    Assert.Equal(0.0, New StepInfo().GtRampTime())
 
     Dim rampTimes As Double() = {10, 4, 7}
     For i As Integer = 0 To 2

@@ -55,6 +55,11 @@ Public Class VariableSelectorTests
       ' Backspace keeps "T", which completes to the first item that begins with it.
       Press(selector.txtMain, "OnKeyPress", New KeyPressEventArgs(ChrW(8)))
       Assert.Equal("Tank", selector.txtMain.Text)
+      ' With no match, Backspace drops only the last character.
+      selector.txtMain.Text = "xyz"
+      selector.txtMain.SelectionStart = 3
+      Press(selector.txtMain, "OnKeyPress", New KeyPressEventArgs(ChrW(8)))
+      Assert.Equal("xy", selector.txtMain.Text)
 
       Press(selector.lstMain, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.A))
       Assert.Equal(5, selector.lstMain.SelectedItems.Count)
