@@ -101,11 +101,6 @@ Friend Class frmList
   End Sub
 	
   Private Sub lstMain_MouseDown(eventSender As System.Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstMain.MouseDown
-    Dim Button As Short = eventArgs.Button \ &H100000
-    Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-    Dim x As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(CSng(eventArgs.X))
-    Dim y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(CSng(eventArgs.Y))
-
     If (lstMain.SelectedItem IsNot Nothing) AndAlso (System.Windows.Forms.TextRenderer.MeasureText(lstMain.SelectedItem.ToString, lstMain.Font).Width > lstMain.Width) Then
       ToolTip1.SetToolTip(lstMain, CStr(lstMain.SelectedItem))
     Else

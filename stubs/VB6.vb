@@ -50,20 +50,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
     Public Function GetItemString(list As ListBox, index As Integer) As String
       Return list.GetItemText(list.Items(index))
     End Function
-
-    Public Function PixelsToTwipsX(pixels As Single) As Single
-      Return pixels * 1440 / ScreenDpi(True)
-    End Function
-
-    Public Function PixelsToTwipsY(pixels As Single) As Single
-      Return pixels * 1440 / ScreenDpi(False)
-    End Function
-
-    Private Function ScreenDpi(horizontal As Boolean) As Single
-      Using screen As Drawing.Graphics = Drawing.Graphics.FromHwnd(IntPtr.Zero)
-        Return If(horizontal, screen.DpiX, screen.DpiY)
-      End Using
-    End Function
   End Module
 
 End Namespace
