@@ -435,7 +435,7 @@ Friend Class Steps
 		End If 
 		' The range test is repeated because the copy above only runs when it passes. An
 		' out-of-range pair therefore returns False even though no error was raised.
-		StepReplicate = (CInt(Err.Number) = 0 And lSource <= mCol.Count And lTarget <= mCol.Count And lSource <> lTarget)
+		StepReplicate = (Err.Number = 0 And lSource <= mCol.Count And lTarget <= mCol.Count And lSource <> lTarget)
 	End Function
 	
 	Function ClearAll() As Boolean

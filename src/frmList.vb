@@ -167,7 +167,7 @@ Friend Class frmList
               Next i
             End If
             'LB_FINDSTRING
-            .SelectedIndex = ChromShared.General.SendMessage(CInt(.Handle.ToInt32), &H18F, -1, s)
+            .SelectedIndex = ChromShared.General.SendMessage(.Handle.ToInt32, &H18F, -1, s)
             If .SelectedIndex >= 0 Then
               txtMain.Text = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstMain, .SelectedIndex)
 
