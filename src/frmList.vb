@@ -67,7 +67,7 @@ Friend Class frmList
 	
   Private Sub lstMain_DoubleClick(eventSender As System.Object, eventArgs As System.EventArgs) Handles lstMain.DoubleClick
     ' Double-click acts as Enter, which selects.
-    lstMain_KeyPress(lstMain, New System.Windows.Forms.KeyPressEventArgs(Chr(13)))
+    lstMain_KeyPress(lstMain, New System.Windows.Forms.KeyPressEventArgs(ControlChars.Cr))
   End Sub
 	
   Private Sub lstMain_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles lstMain.KeyDown
@@ -89,9 +89,9 @@ Friend Class frmList
     Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
     Select Case KeyAscii
       ' Esc cancels and Enter selects, from the list or forwarded from the text box.
-      Case 27
+      Case System.Windows.Forms.Keys.Escape
         Call cmdMain_Click(cmdMain.Item(1), New System.EventArgs())
-      Case 13
+      Case System.Windows.Forms.Keys.Enter
         Call cmdMain_Click(cmdMain.Item(0), New System.EventArgs())
     End Select
     eventArgs.KeyChar = Chr(KeyAscii)
@@ -198,7 +198,7 @@ Friend Class frmList
     Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 
     Select Case KeyAscii
-      Case 8
+      Case System.Windows.Forms.Keys.Back
         With txtMain
           ' Backspace keeps only the text left of the caret minus one character, dropping any
           ' completed tail, e.g. "Temp1" with the caret at 3 becomes "Te".
@@ -215,7 +215,7 @@ Friend Class frmList
           End If
           KeyAscii = 0
         End With
-      Case 27, 13
+      Case System.Windows.Forms.Keys.Escape, System.Windows.Forms.Keys.Enter
         ' Esc and Enter are passed to the list handler so they cancel or select from either
         ' control.
         Call lstMain_KeyPress(lstMain, New System.Windows.Forms.KeyPressEventArgs(Chr(KeyAscii)))
