@@ -312,15 +312,13 @@ Friend Class StepInfo
 		Dim tempManipVar As ManipVar
 		GtRampTime = 0
 		If Not Ramps() Then Exit Function
-		With mvarManipulated
-			For Each tempManipVar In mvarManipulated
-				With tempManipVar
-					If .RampControls.RampType <> 0 Then
-						If .RampControls.RampTime.Value > GtRampTime Then GtRampTime = .RampControls.RampTime.Value
-					End If
-				End With 
-			Next tempManipVar
-		End With 
+		For Each tempManipVar In mvarManipulated
+			With tempManipVar
+				If .RampControls.RampType <> 0 Then
+					If .RampControls.RampTime.Value > GtRampTime Then GtRampTime = .RampControls.RampTime.Value
+				End If
+			End With 
+		Next tempManipVar
 	End Function
 	''' <summary>
 	''' True as soon as any manipulated variable has a RampType other than 0.
@@ -328,16 +326,14 @@ Friend Class StepInfo
 	Public Function Ramps() As Boolean
 		Dim tempManipVar As ManipVar
 		Ramps = False
-		With mvarManipulated
-			For Each tempManipVar In Manipulated
-				With tempManipVar
-					If .RampControls.RampType <> 0 Then
-						Ramps = True
-						Exit For
-					End If
-				End With 
-			Next tempManipVar
-		End With 
+		For Each tempManipVar In Manipulated
+			With tempManipVar
+				If .RampControls.RampType <> 0 Then
+					Ramps = True
+					Exit For
+				End If
+			End With 
+		Next tempManipVar
 	End Function
 	Private Sub Class_Initialize_Renamed()
 		mvarDescription = "Undefined Step Description"
@@ -398,11 +394,9 @@ Friend Class Steps
 					mCol.Item(lTarget).StepControls.StepTime.UOMMult = .StepTime.UOMMult
 					mCol.Item(lTarget).StepControls.StepTime.UOMOffset = .StepTime.UOMOffset
 				End With 
-				With .Others
-					mCol.Item(lTarget).Others.ExecuteScript = False
-					mCol.Item(lTarget).Others.ScriptName = "[Undefined]"
-					mCol.Item(lTarget).Others.TakeSnapshot = False
-				End With 
+				mCol.Item(lTarget).Others.ExecuteScript = False
+				mCol.Item(lTarget).Others.ScriptName = "[Undefined]"
+				mCol.Item(lTarget).Others.TakeSnapshot = False
 				
 				' The target lists are emptied first so that the copy replaces them. Without this
 				' the source entries would be appended after the target's own.
