@@ -242,18 +242,18 @@ Friend Class StepInfo
 	Public Function LongestRamp() As Integer
 		Dim lLoop As Integer
 		Dim tempRamp As Double
-		Dim tempStep As Integer
+		Dim tempIndex As Integer
 		tempRamp = 0
-		tempStep = 0
+		tempIndex = 0
 		With Manipulated
 			For lLoop = 1 To .Count
 				If .Item(lLoop).RampControls.RampTime.Value > tempRamp Then
 					tempRamp = .Item(lLoop).RampControls.RampTime.Value
-					tempStep = lLoop
+					tempIndex = lLoop
 				End If
 			Next lLoop
 		End With 
-		LongestRamp = tempStep
+		LongestRamp = tempIndex
 	End Function
 	
 	Public Property Manipulated() As Manipulated
