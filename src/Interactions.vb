@@ -87,8 +87,7 @@ Friend Class Interactions
     Dim Location As Integer
 
 		NewMember.BlockPath = BlockPath
-		' An Integer is never Nothing, so IntStep is always stored, and it is 0 when omitted.
-		If Not IsNothing(IntStep) Then NewMember.InteractingStep = IntStep
+		NewMember.InteractingStep = IntStep
 		If mCol.Count > 0 Then
 			Location = 0
 			For Each Inter In mCol
